@@ -1,0 +1,146 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace My
+
+  <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
+   Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "16.10.0.0"), _
+   Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+  Partial Friend NotInheritable Class MySettings
+    Inherits Global.System.Configuration.ApplicationSettingsBase
+
+    Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings), MySettings)
+
+#Region "My.Settings 自動保存機能"
+#If _MyType = "WindowsForms" Then
+    Private Shared addedHandler As Boolean
+
+    Private Shared addedHandlerLockObject As New Object
+
+    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+    Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
+      If My.Application.SaveMySettingsOnExit Then
+        My.Settings.Save()
+      End If
+    End Sub
+#End If
+#End Region
+
+    Public Shared ReadOnly Property [Default]() As MySettings
+      Get
+
+#If _MyType = "WindowsForms" Then
+        If Not addedHandler Then
+          SyncLock addedHandlerLockObject
+            If Not addedHandler Then
+              AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+              addedHandler = True
+            End If
+          End SyncLock
+        End If
+#End If
+        Return defaultInstance
+      End Get
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("True")> _
+    Public Property UpgradeRequired() As Boolean
+      Get
+        Return CType(Me("UpgradeRequired"), Boolean)
+      End Get
+      Set(ByVal value As Boolean)
+        Me("UpgradeRequired") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("50, 50")> _
+    Public Property FormLocation() As Global.System.Drawing.Point
+      Get
+        Return CType(Me("FormLocation"), Global.System.Drawing.Point)
+      End Get
+      Set(ByVal value As Global.System.Drawing.Point)
+        Me("FormLocation") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("")> _
+    Public Property SystemInfo() As String
+      Get
+        Return CType(Me("SystemInfo"), String)
+      End Get
+      Set(ByVal value As String)
+        Me("SystemInfo") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("True")> _
+    Public Property OmitComment() As Boolean
+      Get
+        Return CType(Me("OmitComment"), Boolean)
+      End Get
+      Set(ByVal value As Boolean)
+        Me("OmitComment") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+    Public Property UCase() As Boolean
+      Get
+        Return CType(Me("UCase"), Boolean)
+      End Get
+      Set(ByVal value As Boolean)
+        Me("UCase") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+    Public Property Regex() As Boolean
+      Get
+        Return CType(Me("Regex"), Boolean)
+      End Get
+      Set(ByVal value As Boolean)
+        Me("Regex") = value
+      End Set
+    End Property
+
+    <Global.System.Configuration.UserScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+    Public Property CellWordWrap() As Boolean
+      Get
+        Return CType(Me("CellWordWrap"), Boolean)
+      End Get
+      Set(ByVal value As Boolean)
+        Me("CellWordWrap") = value
+      End Set
+    End Property
+  End Class
+End Namespace
+
+Namespace My
+  <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+   Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+   Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+  Friend Module MySettingsProperty
+
+    <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+    Friend ReadOnly Property Settings() As Global.VBSearchKeywords3.My.MySettings
+      Get
+        Return Global.VBSearchKeywords3.My.MySettings.Default
+      End Get
+    End Property
+  End Module
+End Namespace
