@@ -42,7 +42,6 @@ Partial Class dlgMessageBox2R
         '
         'LBL_MESSAGE
         '
-        Me.LBL_MESSAGE.AutoSize = True
         Me.LBL_MESSAGE.Location = New System.Drawing.Point(64, 24)
         Me.LBL_MESSAGE.MaximumSize = New System.Drawing.Size(480, 0)
         Me.LBL_MESSAGE.Name = "LBL_MESSAGE"

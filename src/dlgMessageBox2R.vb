@@ -38,6 +38,7 @@ Public Class dlgMessageBox2R
 
         Me.Text = strTitle
         LBL_MESSAGE.Text = strMessage
+        LBL_MESSAGE.Size = TextRenderer.MeasureText(strMessage, LBL_MESSAGE.Font, LBL_MESSAGE.MaximumSize, TextFormatFlags.WordBreak)
 
         'アイコン
         Select Case intIcon

@@ -42,13 +42,13 @@ Partial Public Class frmVBSearchKeywords3
 
     Private Sub BTN_CANCEL_Click(sender As Object, e As EventArgs) Handles BTN_CANCEL.Click
 
-        '-- ダブルクリックの除外を設定しており、直前にダブルクリックされていない
-        If g_blnEnabledODC = True AndAlso
-            g_objOmitDoubleClick.CheckDoubleClick(True) = False Then
+        '-- 処理中、又はダブルクリックの除外を設定しており、直前にダブルクリックされていない
+        If g_swExcelDuringProc = True OrElse (g_blnEnabledODC = True AndAlso
+            g_objOmitDoubleClick.CheckDoubleClick(True) = False) Then
 
             ' While processing, Cancel only raises the flag that the processing checks.
             If g_swExcelDuringProc = True Then
-                '処理中の時  [基本的に、ここの処理には、来ない (cancel.enable=false のため)]
+                '処理中の時  (Esc は処理中の DoEvents で届く)
                 g_swPrintCancel = True
             Else
                 Close()
@@ -433,6 +433,7 @@ Partial Public Class frmVBSearchKeywords3
                                    MessageBoxDefaultButton.Button1)
                         'ソーステーブル無で終了  
                         If g_tblSouceRowMax < 0 Then
+                            g_swExcelDuringProc = False
                             GP_SetEnabled(True)
                             STS_STATUS.Text = "タイトル、ルートフォルダ、キーワード等を指定して「処理開始」をクリックして下さい。"
                             Exit Sub
@@ -446,6 +447,7 @@ Partial Public Class frmVBSearchKeywords3
                                      "VB.NETキーワード使用一覧作成",
                                    MessageBoxButtons.OK, MessageBoxIcon.Asterisk,
                                    MessageBoxDefaultButton.Button1)
+                    g_swExcelDuringProc = False
                     GP_SetEnabled(True)
                     STS_STATUS.Text = "タイトル、ルートフォルダ、キーワード等を指定して「処理開始」をクリックして下さい。"
                     Exit Sub
