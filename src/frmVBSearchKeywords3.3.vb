@@ -140,6 +140,8 @@ Partial Public Class frmVBSearchKeywords3
                 End If
                 i = i + 1
             Loop
+            ' A cell that started editing before its value was set shows that value.
+            .RefreshEdit()
         End With
 
     End Sub
@@ -180,6 +182,7 @@ Partial Public Class frmVBSearchKeywords3
                             .Rows(i).Cells(0).Value = sr.ReadLine
                             i = i + 1
                         Loop
+                        .RefreshEdit()
                     End With
                     sr.Close()
                 End Using
