@@ -162,4 +162,19 @@ Public Class SearchTests
                 End Sub)
     End Sub
 
+    <Fact>
+    Public Sub SourcesInShiftJisUtf8AndUtf16AreAllRead()
+        Dim strRoot As String = NewFolder()
+        Dim tblLines() As String = {"Module M", "    Dim strMsg As String = ""処理中""", "End Module"}
+        For Each objEncoding As System.Text.Encoding In {System.Text.Encoding.GetEncoding(932), New System.Text.UTF8Encoding(False), System.Text.Encoding.Unicode}
+            File.WriteAllText(Path.Combine(strRoot, objEncoding.WebName & ".vb"), String.Join(vbCrLf, tblLines), objEncoding)
+        Next
+        SetSavedSystems()
+        RunOnUi(Sub()
+                    Dim objForm As frmVBSearchKeywords3 = OpenForm()
+                    Dim objResult As SearchResult = Search(objForm, strRoot, "処理中")
+                    Assert.Equal({"shift_jis.vb", "utf-16.vb", "utf-8.vb"}, objResult.Rows(HitSheet).Select(Function(r) r(1)).OrderBy(Function(n) n).ToArray())
+                End Sub)
+    End Sub
+
 End Class
