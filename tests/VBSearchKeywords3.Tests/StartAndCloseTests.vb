@@ -55,7 +55,11 @@ Public Class StartAndCloseTests
                     Assert.Equal({"販売管理", "会計"}, objForm.CBO_SYSTEM_TITLE.Items.Cast(Of String)().ToArray())
                     Assert.Equal(strRoot, objForm.CCN_TXT_PATHNAME.PathName)
                     objForm.Location = New Point(120, 90)
-                    objForm.Close()
+                    ' Esc closes the window after a run.
+                    Application.RaiseIdle(EventArgs.Empty)
+                    PressKey(objForm, Keys.Escape)
+                    Pump()
+                    Assert.False(objForm.Visible)
                 End Sub)
         With Global.VBSearchKeywords3.My.Settings
             .Save()
