@@ -164,10 +164,22 @@ Public Class Worksheet
     End Sub
 End Class
 
+' A range or a format condition: each edge of its borders by index (9 bottom, 11 inside vertical, -4160 top).
+Public MustInherit Class BorderOwner
+    Private ReadOnly m_objBorders As New Dictionary(Of Integer, Border)
+
+    Public ReadOnly Property Borders(ByVal index As Object) As Border
+        Get
+            If Not m_objBorders.ContainsKey(CInt(index)) Then m_objBorders(CInt(index)) = New Border
+            Return m_objBorders(CInt(index))
+        End Get
+    End Property
+End Class
+
 Public Class Range
+    Inherits BorderOwner
     Friend ReadOnly Sheet As Worksheet
     Friend ReadOnly Row1, Column1, Row2, Column2 As Integer
-    Private ReadOnly m_objBorders As New Dictionary(Of Integer, Border)
 
     Public Property WrapText As Object
     Public Property ColumnWidth As Object
@@ -183,8 +195,8 @@ Public Class Range
         End Get
     End Property
     Private ReadOnly m_objFormatConditions As New FormatConditions
-    Public Property AutoFiltered As Boolean
-    Public Property Selected As Boolean
+    Friend AutoFiltered As Boolean
+    Friend Selected As Boolean
 
     Friend Sub New(ByVal objSheet As Worksheet, ByVal intRow1 As Integer, ByVal intColumn1 As Integer,
                    ByVal intRow2 As Integer, ByVal intColumn2 As Integer)
@@ -238,13 +250,6 @@ Public Class Range
         If Not Sheet.Values.ContainsKey(intRow) Then Sheet.Values(intRow) = New SortedDictionary(Of Integer, Object)
         Sheet.Values(intRow)(intColumn) = objValue
     End Sub
-
-    Public ReadOnly Property Borders(ByVal index As Object) As Border
-        Get
-            If Not m_objBorders.ContainsKey(CInt(index)) Then m_objBorders(CInt(index)) = New Border
-            Return m_objBorders(CInt(index))
-        End Get
-    End Property
 
     Public Sub AutoFilter()
         AutoFiltered = Not AutoFiltered
@@ -301,19 +306,12 @@ Public Class FormatConditions
 End Class
 
 Public Class FormatCondition
-    Private ReadOnly m_objBorders As New Dictionary(Of Integer, Border)
+    Inherits BorderOwner
 
     Public Property Type As Object
     Public Property Formula1 As Object
     Public Property StopIfTrue As Object = True
     Public ReadOnly Property Font As New Font
-
-    Public ReadOnly Property Borders(ByVal index As Object) As Border
-        Get
-            If Not m_objBorders.ContainsKey(CInt(index)) Then m_objBorders(CInt(index)) = New Border
-            Return m_objBorders(CInt(index))
-        End Get
-    End Property
 End Class
 
 Public Class PageSetup
