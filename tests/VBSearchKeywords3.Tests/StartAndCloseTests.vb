@@ -104,6 +104,29 @@ Public Class StartAndCloseTests
                 End Sub)
     End Sub
 
+    ''' <summary>Esc gives Cancel where there is one, else No or the single answer; Enter gives the default button.</summary>
+    <Fact>
+    Public Sub EscAndEnterInTheDialogAnswerAsMessageBoxDoes()
+        RunOnUi(Sub()
+                    Dim getAnswer As Func(Of MessageBoxButtons, MessageBoxDefaultButton, Keys, DialogResult) =
+                        Function(intButtons, intDefault, intKey)
+                            Dim objTimer As New Timer With {.Interval = 20}
+                            AddHandler objTimer.Tick, Sub()
+                                                          Dim objDialog As dlgMessageBox2R = Application.OpenForms.OfType(Of dlgMessageBox2R)().FirstOrDefault(Function(d) d.Visible)
+                                                          If objDialog Is Nothing Then Return
+                                                          objTimer.Stop()
+                                                          PressKey(objDialog, intKey)
+                                                      End Sub
+                            objTimer.Start()
+                            Return modPathFileControl.MessageBox2.DialogShow(Nothing, "質問", "タイトル", intButtons, MessageBoxIcon.Question, intDefault)
+                        End Function
+                    Assert.Equal(DialogResult.Cancel, getAnswer(MessageBoxButtons.YesNoCancel, MessageBoxDefaultButton.Button1, Keys.Escape))
+                    Assert.Equal(DialogResult.No, getAnswer(MessageBoxButtons.YesNo, MessageBoxDefaultButton.Button1, Keys.Escape))
+                    Assert.Equal(DialogResult.OK, getAnswer(MessageBoxButtons.OK, MessageBoxDefaultButton.Button1, Keys.Escape))
+                    Assert.Equal(DialogResult.No, getAnswer(MessageBoxButtons.YesNoCancel, MessageBoxDefaultButton.Button2, Keys.Enter))
+                End Sub)
+    End Sub
+
     ''' <summary>The program started as a person starts it, under this X display, with saved settings that break Form_Load.</summary>
     <Fact>
     Public Sub UnhandledErrorIsLoggedShownAndEndsTheProgram()
