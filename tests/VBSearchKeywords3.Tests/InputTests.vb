@@ -12,7 +12,7 @@ Public Class InputTests
                     ClickOn(objForm.CMS_PASTE)
                     ' Leaving the grid ends any edit, as the click on 処理開始 does.
                     objForm.DGV_KEYWORDS.CurrentCell = Nothing
-                    Assert.Equal({"Dim", "Private Sub"}, objForm.DGV_KEYWORDS.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray())
+                    Assert.Equal({"Dim", "Private Sub"}, Keywords(objForm))
                 End Sub)
     End Sub
 
@@ -27,11 +27,10 @@ Public Class InputTests
         RunOnUi(Sub()
                     Dim objForm As frmVBSearchKeywords3 = OpenForm()
                     DropOn(objForm.DGV_KEYWORDS, strText)
-                    Dim getKeywords As Func(Of String()) = Function() objForm.DGV_KEYWORDS.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
-                    Assert.Equal({"Dim", "Sub Main"}, getKeywords())
+                    Assert.Equal({"Dim", "Sub Main"}, Keywords(objForm))
                     DropOn(objForm.DGV_KEYWORDS, strOther)
                     DropOn(objForm.DGV_KEYWORDS, strText, strOther)
-                    Assert.Equal({"Dim", "Sub Main"}, getKeywords())
+                    Assert.Equal({"Dim", "Sub Main"}, Keywords(objForm))
                 End Sub)
     End Sub
 

@@ -6,11 +6,16 @@ Public Class SearchTests
     Private Const HitSheet As String = "特定キーワード使用一覧"
     Private Const CountSheet As String = "モジュール別状況"
 
-    ''' <summary>Sets title, root and keywords as a person would and runs the search; Yes to the confirmation.</summary>
-    Private Shared Function Search(ByVal objForm As frmVBSearchKeywords3, ByVal strRoot As String, ParamArray keywords As String()) As SearchResult
+    ''' <summary>Sets title, root and keywords as a person would.</summary>
+    Private Shared Sub FillIn(ByVal objForm As frmVBSearchKeywords3, ByVal strRoot As String, ParamArray keywords As String())
         objForm.CBO_SYSTEM_TITLE.Text = "テスト"
         objForm.CCN_TXT_PATHNAME.PathName = strRoot
         TypeKeywords(objForm, keywords)
+    End Sub
+
+    ''' <summary>Fills in the window and runs the search; Yes to the confirmation.</summary>
+    Private Shared Function Search(ByVal objForm As frmVBSearchKeywords3, ByVal strRoot As String, ParamArray keywords As String()) As SearchResult
+        FillIn(objForm, strRoot, keywords)
         Return SearchResult.Run(objForm, DialogResult.Yes)
     End Function
 
@@ -116,9 +121,7 @@ Public Class SearchTests
         SetSavedSystems()
         RunOnUi(Sub()
                     Dim objForm As frmVBSearchKeywords3 = OpenForm()
-                    objForm.CBO_SYSTEM_TITLE.Text = "テスト"
-                    objForm.CCN_TXT_PATHNAME.PathName = strRoot
-                    TypeKeywords(objForm, "NotThere")
+                    FillIn(objForm, strRoot, "NotThere")
                     Dim objResult As SearchResult = SearchResult.Run(objForm, DialogResult.Yes, DialogResult.OK)
                     Assert.Equal("対象となるキーワードは１件もありません。", objResult.Messages(1))
                     Assert.Empty(objResult.Sheets)
@@ -151,9 +154,7 @@ Public Class SearchTests
                                                      End If
                                                  End Sub
                     objKeyTimer.Start()
-                    objForm.CBO_SYSTEM_TITLE.Text = "テスト"
-                    objForm.CCN_TXT_PATHNAME.PathName = strRoot
-                    TypeKeywords(objForm, "Dim")
+                    FillIn(objForm, strRoot, "Dim")
                     Dim objResult As SearchResult = SearchResult.Run(objForm, DialogResult.Yes, DialogResult.Yes)
                     objKeyTimer.Stop()
                     Assert.True(blnPressed)

@@ -145,6 +145,11 @@ Friend Module UiHelper
         End With
     End Sub
 
+    ''' <summary>The keywords that the grid holds, without its new row.</summary>
+    Friend Function Keywords(ByVal objForm As frmVBSearchKeywords3) As String()
+        Return objForm.DGV_KEYWORDS.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+    End Function
+
     ''' <summary>A new folder for one test.</summary>
     Friend Function NewFolder() As String
         Dim strPath As String = Path.Combine(Path.GetTempPath(), "vbsk3-" & Guid.NewGuid().ToString("N").Substring(0, 8))
