@@ -42,10 +42,10 @@ Partial Public Class frmVBSearchKeywords3
                     intIMAX = intIMAX + 1
                     ReDim Preserve g_tblKeyword(intIMAX), tblCellValue(intIMAX)
                     tblCellValue(intIMAX) = strCellValue
-                    ' In case-insensitive mode keywords are stored upper-cased, so the plain-text
-                    ' search can compare them with the upper-cased line. The original text stays
-                    ' in tblCellValue for display.
-                    If Not g_blnCase Then
+                    ' In case-insensitive plain-text mode keywords are stored upper-cased, so the
+                    ' search can compare them with the upper-cased line. A regular expression stays
+                    ' as typed (IgnoreCase handles case). The original text stays in tblCellValue for display.
+                    If Not g_blnCase AndAlso Not g_blnRegex Then
                         g_tblKeyword(intIMAX) = strCellValue.ToUpper
                     Else
                         g_tblKeyword(intIMAX) = strCellValue

@@ -103,6 +103,7 @@ Public Class SearchTests
                     Assert.Equal({"Dim a = ""ABC"""}, getTexts(Search(objForm, strRoot, "^Dim a = ""[A-Z]+""")))
                     objForm.CHK_CASE.Checked = False
                     Assert.Equal({"Dim a = ""ABC""", "Dim b = ""abc"""}, getTexts(Search(objForm, strRoot, """[A-Z]+""")))
+                    Assert.Equal({"Call Foo(a, b)"}, getTexts(Search(objForm, strRoot, "\bfoo\(")))
                     objForm.CHK_REGEX.Checked = False
                     ' AND against OR.
                     Assert.Equal({"Dim a = ""ABC""", "Call Foo(a, b)"}, getTexts(Search(objForm, strRoot, "a =", "Foo")))
