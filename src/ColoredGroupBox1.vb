@@ -69,10 +69,14 @@ Public Class ColoredGroupBox1
     ControlPaint.DrawBorder(e.Graphics, rectBorder, g_objBorderColor, ButtonBorderStyle.Solid)
 
     'テキストの背景を塗りつぶす
-    e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), rectText)
+    Using objBackBrush As New SolidBrush(Me.BackColor)
+      e.Graphics.FillRectangle(objBackBrush, rectText)
+    End Using
 
     'テキストを描く
-    e.Graphics.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), rectText)
+    Using objTextBrush As New SolidBrush(Me.ForeColor)
+      e.Graphics.DrawString(Me.Text, Me.Font, objTextBrush, rectText)
+    End Using
 
   End Sub
 

@@ -379,7 +379,9 @@ Public Class DGV_PATHNAME
         intColWidth = Me.Width - VerticalScrollingOffset - 20
         With Columns(0)
             .Width = intColWidth
+            Dim objOldFont As Font = .DefaultCellStyle.Font
             .DefaultCellStyle.Font = MyFont
+            If objOldFont IsNot Nothing Then objOldFont.Dispose()     ' 置き換えた前回のフォントを解放
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.None
             .SortMode = DataGridViewColumnSortMode.NotSortable
         End With
