@@ -5,11 +5,11 @@ Partial Public Class frmVBSearchKeywords3
 
 
     ' ===============================================================================
-    '   ŠT—v      @: ƒtƒH[ƒ€—pƒ`ƒFƒbƒNˆ—
-    '   à–¾      @: ‚È‚µ
-    '   ˆø”      @: ‚È‚µ
-    '   –ß‚è’l    @: True  - ³íI—¹
-    '           : False - ˆÙíI—¹
+    '   概要      　: フォーム用チェック処理
+    '   説明      　: なし
+    '   引数      　: なし
+    '   戻り値    　: True  - 正常終了
+    '           : False - 異常終了
     ' ===============================================================================
     Private Function FP_CheckForm() As Boolean
         FP_CheckForm = False
@@ -107,11 +107,11 @@ Partial Public Class frmVBSearchKeywords3
         End If
     End Function
     ' ===============================================================================
-    '   ŠT—v      @: ƒTƒuƒtƒHƒ‹ƒ_ˆ—
-    '   à–¾      @: ‚È‚µ
-    '   ˆø”      @: ³íI—¹
-    '   –ß‚è’l    @: True  - ³íI—¹
-    '           : False - ˆÙîI—¹
+    '   概要      　: サブフォルダ処理
+    '   説明      　: なし
+    '   引数      　: strPathName - フォルダパス名
+    '   戻り値    　: True  - 正常終了
+    '           : False - 異常終了
     ' ===============================================================================
     Private Function FP_SubFolderProc_VB(ByVal strPathName As String) As Boolean
         FP_SubFolderProc_VB = False
@@ -188,11 +188,11 @@ Partial Public Class frmVBSearchKeywords3
     End Function
 
     ' ===============================================================================
-    '   ŠT—v      @: ƒTƒuƒtƒHƒ‹ƒ_ˆ—
-    '   à–¾      @: ‚È‚µ
-    '   ˆø”      @: ³íI—¹
-    '   –ß‚è’l    @: True  - ³íI—¹
-    '           : False - ˆÙîI—¹
+    '   概要      　: サブフォルダ処理
+    '   説明      　: なし
+    '   引数      　: strPathName - フォルダパス名
+    '   戻り値    　: True  - 正常終了
+    '           : False - 異常終了
     ' ===============================================================================
     Private Function FP_SubFolderProc_SIN(ByVal strPathName As String) As Boolean
         FP_SubFolderProc_SIN = False
@@ -268,11 +268,11 @@ Partial Public Class frmVBSearchKeywords3
 
     End Function
     ' ===============================================================================
-    '   ŠT—v      @: VB.NETƒt[ƒƒCƒ‹ˆ—
-    '   à–¾      @: ‚È‚µ
-    '   ˆø”      @: ³íI—¹
-    '   –ß‚è’l    @: True  - ³íI—¹
-    '           : False - ˆÙîI—¹
+    '   概要      　: VB.NETファイル処理
+    '   説明      　: なし
+    '   引数      　: strFileName - ファイル名
+    '   戻り値    　: True  - 正常終了
+    '           : False - 異常終了
     ' ===============================================================================
     Private Function FP_VBFileProc(ByVal strFileName As String) As Boolean
         ' tblList columns are program id, file name, start line, procedure and text. tblListSum
@@ -476,23 +476,23 @@ Partial Public Class frmVBSearchKeywords3
     End Function
 
     ' ===============================================================================
-    '   ŠT—v      @: ƒV[ƒg‚Ì‘‚«ž‚ÝØ‚è‘Ö‚¦
-    '   à–¾   ¦1  @: ‚È‚µ
-    '   ˆø”      @: objExcel - ˆ¬‰—“{
+    '   概要      　: シートの書き込み切り替え
+    '   説明   ※1  　: なし
+    '   引数      　: objExcel - Excelオブジェクト
     '           : objWBK   - WorkBook
-    '           : objSH1   - WorkSheetP
-    '           : objSH2   - WorkSheetQ
-    '   –ß‚è’l    @: ‚È‚µ
+    '           : objSH1   - WorkSheet１
+    '           : objSH2   - WorkSheet２
+    '   戻り値    　: なし
     ' ===============================================================================
     Private Sub GP_SetUpSheet(ByRef objExcel As Object, ByRef objWBK As Object,
                               ByRef objSH1 As Object, ByRef objSH2 As Object)
         Dim intSheets As Integer
         Dim intRefMode As Integer
 
-        '' --- ƒV[ƒg”‚ÌŽæ“¾
+        '' --- シート数の取得
         intSheets = objWBK.Worksheets.Count
 
-        '' --- ƒV[ƒg‚Ì‚o‚r‚Å‹Kˆõ”²‚¯‚Ì‚½‚ß‚Ìˆ—
+        '' --- シートのＰＳで規員抜けのための処理
         objExcel.DisplayAlerts = False
 
         ' Sheets are deleted from the last one down, so the indexes still to be deleted stay
@@ -501,31 +501,31 @@ Partial Public Class frmVBSearchKeywords3
             objWBK.Worksheets(intSheets).Delete()
             intSheets = intSheets - 1
         End While
-        '' --- ‘SÁ‚µ‚¾‚ÆƒGƒ‰[
+        '' --- 全消しだとエラー
         If objWBK.Worksheets.Count = 1 Then
             objWBK.Worksheets.Add(After:=objWBK.Worksheets(1))
         End If
 
-        '' --- ‚o‚r‚Ì‘I‘ð
+        '' --- ＰＳの選択
         objSH1 = objWBK.Worksheets(1)
         objSH2 = objWBK.Worksheets(2)
 
-        '' --- ‚q‚d‚e‚d‚q‚d‚m‚b‚d‚r‚s‚x‚k‚d‚̕ۑ¶
+        '' --- ＲＥＦＥＲＥＮＣＥＳＴＹＬＥの保存
         intRefMode = objExcel.ReferenceStyle
         objExcel.ReferenceStyle = CShort(-4150)
 
         Call GP_SetUpSheet_Sheet1(objExcel, objSH1)
         Call GP_SetUpSheet_Sheet2(objExcel, objSH2)
 
-        '' --- ‚q‚d‚e‚d‚q‚d‚m‚b‚d‚r‚s‚x‚k‚d‚ÌØ‚è–ß‚µ
+        '' --- ＲＥＦＥＲＥＮＣＥＳＴＹＬＥの切り戻し
         If objExcel.ReferenceStyle <> intRefMode Then
             objExcel.ReferenceStyle = intRefMode
         End If
 
-        '' --- ‚o‚r‚Ì—LŒø‰»
+        '' --- ＰＳの有効化
         objSH1.Activate()
 
-        '' --- ƒGƒ‰[ˆ—‚ÌØ‚è–ß‚µ
+        '' --- エラー処理の切り戻し
         objExcel.DisplayAlerts = True
     End Sub
 
