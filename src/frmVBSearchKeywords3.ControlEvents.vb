@@ -121,7 +121,7 @@ Partial Public Class frmVBSearchKeywords3
         If ClipboardText.Length = 0 Then Exit Sub
 
         '配列へ一括転記 
-        arrLine = ClipboardText.Split(ChrW(&HD))
+        arrLine = ClipboardText.Split(vbCr)
         i = 0
         intNO = -1
         With DGV_KEYWORDS
@@ -518,13 +518,13 @@ Partial Public Class frmVBSearchKeywords3
 
                 ' The second bound, 4, means five columns, which must match the five-column range
                 ' written to the sheet.
-                ReDim aryCells(intRows, 4)
+                ReDim aryCells(intRows, g_cnsFldCnt)
 
                 intIndex = 0
                 Do While intIndex <= intRows
 
                     intColumns = 0
-                    Do While intColumns <= 4
+                    Do While intColumns <= g_cnsFldCnt
                         aryCells(intIndex, intColumns) = g_tblSouceRow(intIndex)(intColumns)
                         intColumns = intColumns + 1
                     Loop
@@ -537,13 +537,13 @@ Partial Public Class frmVBSearchKeywords3
 
                 ' The second bound, 2, means three columns, matching the three-column range on the
                 ' second sheet.
-                ReDim aryCells2(intRows2, 2)
+                ReDim aryCells2(intRows2, g_cnsFldCnt2)
 
                 intIndex = 0
                 Do While intIndex <= intRows2
 
                     intColumns = 0
-                    Do While intColumns <= 2
+                    Do While intColumns <= g_cnsFldCnt2
                         aryCells2(intIndex, intColumns) = g_tblSouceRow2(intIndex)(intColumns)
                         intColumns = intColumns + 1
 

@@ -9,19 +9,17 @@ Partial Public Class frmVBSearchKeywords3
             'セルの書式設定：複数列VBのコードが同じである場合、罫線で両者を区別する
             With .Columns("$A:$D")
                 If CHK_SEPARATE_MODULE.Checked = True Then
-                    ' Type 2 is an expression condition. The R1C1 formula draws a top border where
+                    ' The R1C1 formula draws a top border where
                     ' column 1 (or column 1 or 2 when modules are separated) differs from the row
                     ' above, marking each new group.
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=OR(RC1<>R[-1]C1,RC2<>R[-1]C2)")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=OR(RC1<>R[-1]C1,RC2<>R[-1]C2)")
                 Else
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=RC1<>R[-1]C1")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=RC1<>R[-1]C1")
                 End If
-                ' -4160 is the top edge; 1, 2 and -4105 give a thin, continuous, automatic-colour
-                ' line.
-                With .FormatConditions(1).Borders(-4160S)
-                    .LineStyle = 1S
-                    .Weight = 2S
-                    .ColorIndex = -4105S
+                With .FormatConditions(1).Borders(xlTop)
+                    .LineStyle = xlContinuous
+                    .Weight = xlThin
+                    .ColorIndex = xlAutomatic
                 End With
             End With
             With .Columns("$E")
@@ -29,32 +27,32 @@ Partial Public Class frmVBSearchKeywords3
                     ' A row that starts a new group and is a comment needs both the border and the
                     ' green font, so condition 1 joins both tests. Conditions 2 and 3 cover each
                     ' case alone, so keep this order.
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=AND(OR(RC1<>R[-1]C1,RC2<>R[-1]C2),LEFT(RC,1)=""'"")")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=AND(OR(RC1<>R[-1]C1,RC2<>R[-1]C2),LEFT(RC,1)=""'"")")
                 Else
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=AND(RC1<>R[-1]C1,LEFT(RC,1)=""'"")")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=AND(RC1<>R[-1]C1,LEFT(RC,1)=""'"")")
                 End If
                 With .FormatConditions(1)
                     .Font.ColorIndex = 10   '濃い緑
-                    With .Borders(-4160S)
-                        .LineStyle = 1S
-                        .Weight = 2S
-                        .ColorIndex = -4105S
+                    With .Borders(xlTop)
+                        .LineStyle = xlContinuous
+                        .Weight = xlThin
+                        .ColorIndex = xlAutomatic
                     End With
                 End With
                 If CHK_SEPARATE_MODULE.Checked = True Then
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=OR(RC1<>R[-1]C1,RC2<>R[-1]C2)") '#ここは、Cel.FormatConditions(1)だと上書きされて消えてしまう（それで初期化必要）
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=OR(RC1<>R[-1]C1,RC2<>R[-1]C2)") '#ここは、Cel.FormatConditions(1)だと上書きされて消えてしまう（それで初期化必要）
                 Else
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=RC1<>R[-1]C1")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=RC1<>R[-1]C1")
                 End If
                 ' Index 2 is the second condition added to column E, the border-only case.
-                With .FormatConditions(2).Borders(-4160S)
-                    .LineStyle = 1S
-                    .Weight = 2S
-                    .ColorIndex = -4105S
+                With .FormatConditions(2).Borders(xlTop)
+                    .LineStyle = xlContinuous
+                    .Weight = xlThin
+                    .ColorIndex = xlAutomatic
                 End With
                 ' A comment line, one starting with an apostrophe, gets the green font even
                 ' without a group change.
-                .FormatConditions.Add([Type]:=2S, Formula1:="=LEFT(RC,1)=""'""")
+                .FormatConditions.Add([Type]:=xlExpression, Formula1:="=LEFT(RC,1)=""'""")
                 .FormatConditions(3).Font.ColorIndex = 10   '濃い緑
             End With
         End With
@@ -68,17 +66,17 @@ Partial Public Class frmVBSearchKeywords3
                 If CHK_SEPARATE_MODULE.Checked = True Then
                     ' ROW()>2 skips the header and the first data row, so no border is drawn under
                     ' the header.
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=AND(ROW()>2,OR(RC1<>R[-1]C1,RC2<>R[-1]C2))")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=AND(ROW()>2,OR(RC1<>R[-1]C1,RC2<>R[-1]C2))")
                 Else
-                    .FormatConditions.Add([Type]:=2S, Formula1:="=AND(ROW()>2,RC1<>R[-1]C1)")
+                    .FormatConditions.Add([Type]:=xlExpression, Formula1:="=AND(ROW()>2,RC1<>R[-1]C1)")
                 End If
                 ' Count picks the condition just added, so this does not depend on how many came
                 ' before.
                 With .FormatConditions(.FormatConditions.Count)
-                    With .Borders(-4160S)
-                        .LineStyle = 1S
+                    With .Borders(xlTop)
+                        .LineStyle = xlContinuous
                         .TintAndShade = 0
-                        .Weight = 2S
+                        .Weight = xlThin
                     End With
                     ' StopIfTrue False lets the column E green-font condition also apply to a cell
                     ' that gets this border.
@@ -87,7 +85,7 @@ Partial Public Class frmVBSearchKeywords3
             End With
             With .Columns("$E")
                 ' ROW()>=2 keeps the header out of the comment colouring.
-                .FormatConditions.Add([Type]:=2S, Formula1:="=AND(ROW()>=2,LEFT(RC,1)=""'"")")
+                .FormatConditions.Add([Type]:=xlExpression, Formula1:="=AND(ROW()>=2,LEFT(RC,1)=""'"")")
                 With .FormatConditions(.FormatConditions.Count)
                     With .Font
                         .Color = -16738048  '濃い緑
@@ -125,7 +123,7 @@ Partial Public Class frmVBSearchKeywords3
                     .Orientation = 2S   '横
                     .Draft = False
                     .PaperSize = 9S     'A4
-                    .FirstPageNumber = -4105S
+                    .FirstPageNumber = xlAutomatic
                     If g_blnCellWordWrap = True Then
                         .Zoom = 100
                     Else
@@ -166,7 +164,7 @@ Partial Public Class frmVBSearchKeywords3
                     .Orientation = 1S   '縦
                     .Draft = False
                     .PaperSize = 9S     'A4
-                    .FirstPageNumber = -4105S
+                    .FirstPageNumber = xlAutomatic
                     If g_blnCellWordWrap = True Then
                         .Zoom = 100
                     Else

@@ -277,7 +277,7 @@ Partial Public Class frmVBSearchKeywords3
     Private Function FP_VBFileProc(ByVal strFileName As String) As Boolean
         ' tblList columns are program id, file name, start line, procedure and text. tblListSum
         ' holds program id, file name and match count.
-        Dim tblList(4), tblListSum(2) As Object
+        Dim tblList(g_cnsFldCnt), tblListSum(g_cnsFldCnt2) As Object
         Dim objFileInfo As New System.IO.FileInfo(strFileName)
         tblList(0) = g_strProgramId
         tblList(1) = objFileInfo.Name
