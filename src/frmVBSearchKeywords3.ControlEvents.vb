@@ -187,7 +187,7 @@ Partial Public Class frmVBSearchKeywords3
                     sr.Close()
                 End Using
             Catch ex As Exception
-                MessageBox2.DialogShow(CType(Me, Form),
+                MessageBox2.DialogShow(Me,
                                    "ファイルの読み出しに失敗しました。" & ControlChars.CrLf & ex.Message,
                                     "VB.NETキーワード使用一覧作成",
                                     MessageBoxButtons.OK, MessageBoxIcon.Error,
@@ -221,7 +221,7 @@ Partial Public Class frmVBSearchKeywords3
             'データが中に含まれているか？ -- 含まれている
             If DGV_KEYWORDS.Rows.Count > 0 AndAlso DGV_KEYWORDS.Rows(0).IsNewRow = False Then
 
-                If MessageBox2.DialogShow(CType(Me, Form),
+                If MessageBox2.DialogShow(Me,
                                                "「検索キーワード」を消去します。" & ControlChars.CrLf &
                                                "よろしいですね？",
                                            "VB.NETキーワード使用一覧作成",
@@ -246,7 +246,7 @@ Partial Public Class frmVBSearchKeywords3
             'データが中に含まれているか？ -- 含まれている
             If CCN_DGV_PATHNAME.PathName.Length <> 0 Then
                 'パス名    
-                If MessageBox2.DialogShow(CType(Me, Form),
+                If MessageBox2.DialogShow(Me,
                                                "「検索を除外するフォルダ」を消去します。" & ControlChars.CrLf &
                                                "よろしいですね？",
                                            "VB.NETキーワード使用一覧作成",
@@ -278,7 +278,7 @@ Partial Public Class frmVBSearchKeywords3
             End If
 
             'システムテーブルから該当データを削除
-            If MessageBox2.DialogShow(CType(Me, Form),
+            If MessageBox2.DialogShow(Me,
                                            "システムタイトル「" & CBO_SYSTEM_TITLE.Text & "」を削除します。" & ControlChars.CrLf &
                                            "よろしいですね？",
                                        "VB.NETキーワード使用一覧作成",
@@ -350,23 +350,22 @@ Partial Public Class frmVBSearchKeywords3
 
     Private Sub MNU_GUIDE_Click(sender As Object, e As EventArgs) Handles MNU_GUIDE.Click
 
-        Dim strETAspx As String
-        Dim ex As System.Exception
+        Dim strPathName As String
 
         'If -- ダブルクリックの除外を設定しており、直前にダブルクリックされていない
         If g_blnEnabledODC = True AndAlso
             g_objOmitDoubleClick.CheckDoubleClick(False) = False Then
 
-            strETAspx = My.Application.Info.DirectoryPath
+            strPathName = My.Application.Info.DirectoryPath
             ' Adds the separator only when it is missing, so the file name joins cleanly.
-            If strETAspx.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then
-                strETAspx = strETAspx + System.IO.Path.DirectorySeparatorChar
+            If strPathName.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then
+                strPathName = strPathName + System.IO.Path.DirectorySeparatorChar
             End If
             Try
-                System.Diagnostics.Process.Start(strETAspx & "VB.NETキーワード使用一覧3.txt")
-            Catch ex
+                System.Diagnostics.Process.Start(strPathName & "VB.NETキーワード使用一覧3.txt")
+            Catch ex As Exception
                 'システムエラー - メッセージボックス表示
-                MessageBox2.DialogShow(CType(Me, Form),
+                MessageBox2.DialogShow(Me,
                                    ex.Message,
                                   "VBSearchKeywords3",
                                    MessageBoxButtons.OK, MessageBoxIcon.Exclamation,
@@ -391,7 +390,7 @@ Partial Public Class frmVBSearchKeywords3
 
             '   ③ 処理開始確認
 
-            If MessageBox2.DialogShow(CType(Me, Form),
+            If MessageBox2.DialogShow(Me,
                            "指定の内容で処理を開始します。" & ControlChars.CrLf &
                            "よろしいですね？" & ControlChars.CrLf &
                            ControlChars.CrLf & "※処理中はExcelを操作しないで下さい。",
@@ -419,8 +418,6 @@ Partial Public Class frmVBSearchKeywords3
                 ReDim g_tblSouceRow2(g_tblSouceRow2Max)
 
                 'どのフォルダを選んだか？  -- VB.NET 
-                Dim strETAspx_Info As String
-                strETAspx_Info = String.Empty
 
                 ' OrElse and AndAlso run only the search of the checked option.
                 If (OPT_VB.Checked = True AndAlso FP_SubFolderProc_VB(g_strRootPathName) = False) OrElse
@@ -429,7 +426,7 @@ Partial Public Class frmVBSearchKeywords3
                     ' those partial results.
                     If g_strFatalErrMSG.Length <> 0 Then
                         'エラー終了 - メッセージボックス表示
-                        MessageBox2.DialogShow(CType(Me, Form),
+                        MessageBox2.DialogShow(Me,
                                    g_strFatalErrMSG,
                                     "VB.NETキーワード使用一覧作成",
                                    MessageBoxButtons.OK, MessageBoxIcon.Error,
@@ -444,9 +441,8 @@ Partial Public Class frmVBSearchKeywords3
                     End If
                 ElseIf g_tblSouceRowMax < 0 Then
                     '対象件数無しの時、メッセージボックス表示後、開始性処理前と同じ状態に戻し終了
-                    strETAspx_Info = "対象となるキーワードは１件もありません。"
-                    MessageBox2.DialogShow(CType(Me, Form),
-                                   strETAspx_Info,
+                    MessageBox2.DialogShow(Me,
+                                   "対象となるキーワードは１件もありません。",
                                      "VB.NETキーワード使用一覧作成",
                                    MessageBoxButtons.OK, MessageBoxIcon.Asterisk,
                                    MessageBoxDefaultButton.Button1)
@@ -475,7 +471,7 @@ Partial Public Class frmVBSearchKeywords3
                 '   Object取得 　：　　Excel Book 
 
                 'If -- ブック取得処理 -- 失敗
-                If FP_GetWorkbook(CType(Me, Form), String.Empty, objAppExcel, objWorkbook, 0, False, Me.OPT_NEW_INSTANCE.Checked, True, True) = False Then
+                If FP_GetWorkbook(Me, String.Empty, objAppExcel, objWorkbook, 0, False, Me.OPT_NEW_INSTANCE.Checked, True, True) = False Then
                     '   キャンセル
                     GP_SetEnabled(True)
                     STS_STATUS.Text = "タイトル、ルートフォルダ、キーワード等を指定して「処理開始」をクリックして下さい。"
@@ -719,7 +715,7 @@ Partial Public Class frmVBSearchKeywords3
                 If intRowsMax < g_tblSouceRowMax Then
 
                     'ソーステーブル総件数
-                    MessageBox2.DialogShow(CType(Me, Form),
+                    MessageBox2.DialogShow(Me,
                         "実際の件数は、" & (g_tblSouceRowMax + 1).ToString & "件です。" & ControlChars.CrLf &
                                          "※Excelの収容限度を超えました。",
                                           "VB.NETキーワード使用一覧作成",

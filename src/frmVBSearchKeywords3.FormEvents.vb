@@ -242,10 +242,10 @@ Partial Public Class frmVBSearchKeywords3
                 With g_tblSystem(w_intCnt)
                     ' NO is 1-based, while the array index is 0-based.
                     .NO = w_intCnt + 1
-                    .SYS_NAME = w_strColumn(0).ToString.Trim
+                    .SYS_NAME = w_strColumn(0).Trim
                     ' Every row must have at least a name and a root column, otherwise indexing
                     ' column 1 throws.
-                    .ROOTPATH = w_strColumn(1).ToString.Trim
+                    .ROOTPATH = w_strColumn(1).Trim
                     If w_strColumn.GetUpperBound(0) >= 2 Then
                         ' For example, columns 0 to 4 give OMITPATH(0 To 2), which takes columns
                         ' 2, 3 and 4.
@@ -253,7 +253,7 @@ Partial Public Class frmVBSearchKeywords3
                         w_intCnt2 = 2
                         Dim w_intIdx As Integer = 0
                         While w_intCnt2 <= w_strColumn.GetUpperBound(0)
-                            .OMITPATH(w_intIdx) = w_strColumn(w_intCnt2).ToString.Trim
+                            .OMITPATH(w_intIdx) = w_strColumn(w_intCnt2).Trim
                             w_intCnt2 = w_intCnt2 + 1
                             w_intIdx = w_intIdx + 1
                         End While
@@ -289,12 +289,11 @@ Partial Public Class frmVBSearchKeywords3
         '-------------------------------------------------
         'ステータスバー 表示文字最大MAX値
         '-------------------------------------------------
-        Dim w_intStatusBarWidth As Integer = StatusStrip1.Width
         ' This TextBox only measures how many characters of the status font fit the strip width.
         ' It is disposed right after.
         Dim w_objTextBox As New TextBox
         w_objTextBox.Font = STS_STATUS.Font
-        w_objTextBox.Width = w_intStatusBarWidth
+        w_objTextBox.Width = StatusStrip1.Width
         '-------------------------------------------------
         g_intStatusLength = FP_GetLengthShowable(w_objTextBox) - 16 '16DOT少ない値 適応桁数で良い
         w_objTextBox.Dispose()

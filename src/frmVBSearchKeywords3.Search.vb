@@ -15,7 +15,7 @@ Partial Public Class frmVBSearchKeywords3
         FP_CheckForm = False
 
         Dim strErrMSG As String = String.Empty
-        g_strSystemTitle = String.Empty & CBO_SYSTEM_TITLE.Text.ToString.Trim
+        g_strSystemTitle = String.Empty & CBO_SYSTEM_TITLE.Text.Trim
         If g_strSystemTitle.Length = 0 Then
             GP_AppendMessage(strErrMSG, "「システムタイトル」が入力されていません。")
         End If
