@@ -32,8 +32,8 @@ Public Class clsMessageBox2R
         Try
             ' A form shown with ShowDialog is hidden, not disposed, when it closes, so Using
             ' disposes it. A Return inside the block still runs that disposal.
-            Using MessageBox2 As dlgMessageBox2R = New dlgMessageBox2R
-                With MessageBox2
+            Using objDialog As New dlgMessageBox2R
+                With objDialog
                     .SetMessageBox(strMessage, strTitle, intButtons, intIcon, intDefault)
 
                     If FP_CanUseOwnerForm(objOwner) Then
@@ -67,8 +67,8 @@ Public Class clsMessageBox2R
                                Optional ByVal intIcon As MessageBoxIcon = MessageBoxIcon.None, _
                                Optional ByVal intDefault As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
         Try
-            Using MessageBox2 As dlgMessageBox2R = New dlgMessageBox2R
-                With MessageBox2
+            Using objDialog As New dlgMessageBox2R
+                With objDialog
                     .SetMessageBox(strMessage, strTitle, intButtons, intIcon, intDefault)
 
                     If FP_CanUseOwnerForm(g_objOwnerForm) Then
@@ -101,8 +101,8 @@ Public Class clsMessageBox2R
                                  ByVal intIcon As MessageBoxIcon, _
                                  Optional ByVal intDefault As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1) As DialogResult
         Try
-            Using MessageBox2 As dlgMessageBox2R = New dlgMessageBox2R
-                With MessageBox2
+            Using objDialog As New dlgMessageBox2R
+                With objDialog
                     .SetMessageBox(strMessage, strTitle, intButtons, intIcon, intDefault)
                     ' Set before ShowDialog so the value is already in place when the dialog
                     ' opens.

@@ -557,16 +557,16 @@ Partial Public Class frmVBSearchKeywords3
 
                 GP_SetUpSheet(objAppExcel, objWorkbook, objWorksheet, objWorksheet2)
 
-                Dim lngRow As Integer
+                Dim intLastRow As Integer
 
                 'Disp Lists
-                lngRow = intRows + 2
+                intLastRow = intRows + 2
 
                 With objWorksheet
 
                     ' One assignment of the 2-D array fills the whole block in a single COM call.
                     ' The range size must match the array's bounds.
-                    .Range(.Cells(2, 1), .Cells(lngRow, 5)).Value = aryCells
+                    .Range(.Cells(2, 1), .Cells(intLastRow, 5)).Value = aryCells
 
                     ' A failure setting the print header or footer is ignored, so the data already
                     ' written stays.
@@ -585,11 +585,11 @@ Partial Public Class frmVBSearchKeywords3
 
                 End With
 
-                lngRow = intRows2 + 2
+                intLastRow = intRows2 + 2
 
                 With objWorksheet2
 
-                    .Range(.Cells(2, 1), .Cells(lngRow, 3)).Value = aryCells2
+                    .Range(.Cells(2, 1), .Cells(intLastRow, 3)).Value = aryCells2
 
                     Try
 

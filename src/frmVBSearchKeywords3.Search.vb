@@ -293,80 +293,80 @@ Partial Public Class frmVBSearchKeywords3
         Dim tblCode() As String = FP_GetCode(bytWk).GetString(bytWk).Split(vbCr)
 
         Dim intI As Integer = 0
-        Dim strIX, strOriginalCode, strUpperCode As String
-        Dim intIX, intCRX, intStartLine As Integer
+        Dim strOriginalCode, strUpperCode As String
+        Dim intIX, intCRX, intStartLine, intJ As Integer
         Dim strPrevLine As String = String.Empty
         Dim strNextLine As String = String.Empty
         g_strProcedure = String.Empty
 
         Dim intMatch As Integer = 0 : intCRX = tblCode.GetUpperBound(0)
-        Dim blnLineFooding As Boolean = False
-        Dim blnLine1, blnOutput As Boolean
+        Dim blnContinuing As Boolean = False
+        Dim blnCommentOrBlank, blnOutput As Boolean
         Dim intSUM As Integer
-        Dim strMatchKeyword As String
-        Dim strLine1 As String = String.Empty
+        Dim intMatchPos As Integer
+        Dim strStatement As String = String.Empty
         Dim strWork, strOutput As String
         While intI <= intCRX
             intIX = intI + 1
             strOriginalCode = tblCode(intI).Trim
             strUpperCode = strOriginalCode.ToUpper
-            blnLine1 = strUpperCode.Length = 0 OrElse strUpperCode.StartsWith("'") OrElse
+            blnCommentOrBlank = strUpperCode.Length = 0 OrElse strUpperCode.StartsWith("'") OrElse
                 strUpperCode = "REM" OrElse strUpperCode.StartsWith("REM ")
             ' Comment lines are never treated as continued, even when they end in " _".
-            Dim blnContinued As Boolean = (Not blnLine1 AndAlso strOriginalCode.EndsWith(" _"))
+            Dim blnContinued As Boolean = (Not blnCommentOrBlank AndAlso strOriginalCode.EndsWith(" _"))
             If blnContinued Then
                 strOriginalCode = strOriginalCode.Substring(0, strOriginalCode.Length - 2)
             End If
 
-            If blnLineFooding Then
+            If blnContinuing Then
                 ' No space is added after "(", so a call split across lines joins as "Foo(a, b)"
                 ' rather than "Foo( a, b)".
-                If strLine1.EndsWith("(") Then
-                    strLine1 = strLine1 & strOriginalCode
+                If strStatement.EndsWith("(") Then
+                    strStatement = strStatement & strOriginalCode
                 Else
                     If strOriginalCode.Length > 0 Then
-                        strLine1 = strLine1 & Space(1) & strOriginalCode
+                        strStatement = strStatement & Space(1) & strOriginalCode
                     End If
                 End If
             Else
                 ' The line number reported for a match is the first physical line of the logical
                 ' statement.
-                intStartLine = intIX : strLine1 = strOriginalCode
+                intStartLine = intIX : strStatement = strOriginalCode
             End If
 
-            blnLineFooding = blnContinued
+            blnContinuing = blnContinued
             ' Only a complete logical statement is matched. Continued pieces are collected until
             ' the last one arrives.
             blnOutput = Not blnContinued
-            If blnLine1 AndAlso g_blnOmitComment Then
+            If blnCommentOrBlank AndAlso g_blnOmitComment Then
                 blnOutput = False
-            ElseIf strLine1.Length = 0 Then   '' if line is null, next line process
+            ElseIf strStatement.Length = 0 Then   '' if line is null, next line process
                 blnOutput = False
             End If
 
             If blnOutput Then
                 If g_blnPrevNext Then
                     strNextLine = String.Empty
-                    strIX = intI + 1
+                    intJ = intI + 1
                     ' The next line is the next physical line that is neither blank nor a comment.
                     ' It is not joined with its continuations.
-                    While strIX <= intCRX
-                        strOriginalCode = tblCode(strIX).Trim
+                    While intJ <= intCRX
+                        strOriginalCode = tblCode(intJ).Trim
                         strUpperCode = strOriginalCode.ToUpper
                         If Not (strUpperCode.Length = 0 OrElse strUpperCode.StartsWith("'") OrElse strUpperCode = "REM" OrElse strUpperCode.StartsWith("REM ")) Then
                             strNextLine = strOriginalCode.Trim
                             Exit While
                         End If
-                        strIX = strIX + 1
+                        intJ = intJ + 1
                     End While
                 End If
 
                 ' The added space lets a word at the end of the statement match the
                 ' space-delimited tests below. The stored text keeps this space.
-                strLine1 = strLine1 & Space(1)
-                strUpperCode = strLine1.ToUpper
-                If Not blnLine1 Then
-                    strMatchKeyword = -1
+                strStatement = strStatement & Space(1)
+                strUpperCode = strStatement.ToUpper
+                If Not blnCommentOrBlank Then
+                    intMatchPos = -1
                     Select Case True
                         ' Lines that contain END SUB or EXIT SUB are not declarations, unless they
                         ' start with FRIEND SUB.
@@ -374,19 +374,19 @@ Partial Public Class frmVBSearchKeywords3
                             ' InStr is 1-based, so adding the keyword length minus one gives the
                             ' 0-based index just after "SUB ". For "PRIVATE SUB FOO(", InStr gives
                             ' 8, and 8 + 4 = 12 is where "FOO(" starts.
-                            strMatchKeyword = InStr(strUpperCode, " SUB ", CompareMethod.Text) + 4
+                            intMatchPos = InStr(strUpperCode, " SUB ", CompareMethod.Text) + 4
                         Case (strUpperCode.Contains(" FUNCTION ") AndAlso (strUpperCode.StartsWith("FRIEND FUNCTION ") OrElse Not (strUpperCode.Contains("END FUNCTION") OrElse strUpperCode.Contains(" EXIT FUNCTION"))))
-                            strMatchKeyword = InStr(strUpperCode, " FUNCTION ", CompareMethod.Text) + 9
+                            intMatchPos = InStr(strUpperCode, " FUNCTION ", CompareMethod.Text) + 9
                         Case (strUpperCode.Contains(" PROPERTY ") AndAlso (strUpperCode.StartsWith("FRIEND PROPERTY ") OrElse Not (strUpperCode.Contains("END PROPERTY") OrElse strUpperCode.Contains(" EXIT PROPERTY"))))
-                            strMatchKeyword = InStr(strUpperCode, " PROPERTY ", CompareMethod.Text) + 9
+                            intMatchPos = InStr(strUpperCode, " PROPERTY ", CompareMethod.Text) + 9
                     End Select
-                    If strMatchKeyword > 0 Then
-                        strWork = strLine1.Substring(strMatchKeyword)
-                        strMatchKeyword = InStr(strWork, "(", CompareMethod.Binary)
-                        If strMatchKeyword > 0 Then
+                    If intMatchPos > 0 Then
+                        strWork = strStatement.Substring(intMatchPos)
+                        intMatchPos = InStr(strWork, "(", CompareMethod.Binary)
+                        If intMatchPos > 0 Then
                             ' When there is no "(" after the name, the previous procedure name is
                             ' kept.
-                            g_strProcedure = strWork.Substring(0, strMatchKeyword - 1)
+                            g_strProcedure = strWork.Substring(0, intMatchPos - 1)
                         End If
                     Else
                         strWork = strUpperCode.Trim
@@ -399,31 +399,31 @@ Partial Public Class frmVBSearchKeywords3
                 End If
 
                 '' --- get sum of tblKeyword() match
-                intSUM = 0 : strIX = 0
+                intSUM = 0 : intJ = 0
                 If Not g_blnRegex Then
                     If g_blnCase Then
-                        strUpperCode = strLine1
+                        strUpperCode = strStatement
                     End If
-                    While strIX <= g_tblKeywordMAX
+                    While intJ <= g_tblKeywordMAX
                         ' Contains counts each keyword at most once per statement. intSUM is the
                         ' number of distinct keywords found, compared with g_tblKeywordNeed.
-                        If strUpperCode.Contains(g_tblKeyword(strIX)) Then
+                        If strUpperCode.Contains(g_tblKeyword(intJ)) Then
                             intSUM = intSUM + 1
                         End If
-                        strIX = strIX + 1
+                        intJ = intJ + 1
                     End While
                 Else
-                    While strIX <= g_tblKeywordMAX
+                    While intJ <= g_tblKeywordMAX
                         If Not g_blnCase Then
-                            If Regex.IsMatch(strLine1, g_tblKeyword(strIX), System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                            If Regex.IsMatch(strStatement, g_tblKeyword(intJ), System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                                 intSUM = intSUM + 1
                             End If
                         Else
-                            If Regex.IsMatch(strLine1, g_tblKeyword(strIX), System.Text.RegularExpressions.RegexOptions.None) Then
+                            If Regex.IsMatch(strStatement, g_tblKeyword(intJ), System.Text.RegularExpressions.RegexOptions.None) Then
                                 intSUM = intSUM + 1
                             End If
                         End If
-                        strIX = strIX + 1
+                        intJ = intJ + 1
                     End While
                 End If
 
@@ -432,9 +432,9 @@ Partial Public Class frmVBSearchKeywords3
                     tblList(2) = intStartLine
                     tblList(3) = g_strProcedure
                     If g_blnPrevNext Then
-                        strWork = strPrevLine & vbLf & strLine1 & vbLf & strNextLine
+                        strWork = strPrevLine & vbLf & strStatement & vbLf & strNextLine
                     Else
-                        strWork = strLine1
+                        strWork = strStatement
                     End If
                     ' Excel treats a leading apostrophe as a text prefix and hides it. Doubling it
                     ' keeps the comment mark visible in the cell.
@@ -460,7 +460,7 @@ Partial Public Class frmVBSearchKeywords3
                 If g_blnPrevNext Then
                     ' strPrevLine tracks only statements that reached matching, so omitted
                     ' comments and blank lines are never shown as the previous line.
-                    strPrevLine = strLine1
+                    strPrevLine = strStatement
                 End If
             End If
 
