@@ -9,9 +9,8 @@ Partial Public Class frmVBSearchKeywords3
             'セルの書式設定：複数列VBのコードが同じである場合、罫線で両者を区別する
             With .Columns("$A:$D")
                 If CHK_SEPARATE_MODULE.Checked = True Then
-                    ' The R1C1 formula draws a top border where
-                    ' column 1 (or column 1 or 2 when modules are separated) differs from the row
-                    ' above, marking each new group.
+                    ' The R1C1 formula draws a top border where column 1 (or column 1 or 2 when
+                    ' modules are separated) differs from the row above, marking each new group.
                     .FormatConditions.Add([Type]:=xlExpression, Formula1:="=OR(RC1<>R[-1]C1,RC2<>R[-1]C2)")
                 Else
                     .FormatConditions.Add([Type]:=xlExpression, Formula1:="=RC1<>R[-1]C1")
